@@ -98,7 +98,7 @@ Partial Class frmaccesspoint
             End If
         End If
     End Sub
-    Private Sub frmaccesspoint_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmaccesspoint_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Select Case e.CloseReason
             Case CloseReason.UserClosing
                 ' Only a user-initiated close is blocked while a flash card window is open. Other
@@ -113,7 +113,7 @@ Partial Class frmaccesspoint
 
         End Select
     End Sub
-    Private Sub frmaccesspoint_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmaccesspoint_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Every query on this form filters on deviceused, so it must be set before the populate
         ' calls below.
         deviceused = "AP1"

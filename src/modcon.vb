@@ -1,5 +1,5 @@
 Imports System.Data.OleDb
-Module modcon
+Public Module modcon
     Public gstrpath As String
     Public gstrpath1 As String
     Public Connection As OleDbConnection
