@@ -398,8 +398,10 @@ Partial Class frmaccesspoint
         Dim macfilter As String = ""
         Dim netname As String = ""
         Dim netchanel As String = ""
-        ' The DHCP configuration is saved first, then the wireless row is replaced.
+        ' The DHCP configuration is saved first, then the Static IP page when that type is chosen,
+        ' then the wireless row is replaced.
         save_accpointdhcpconf()
+        If cmbbasicsetup.SelectedItem = "Static IP" Then save_accpointstaticipconf()
         basicsetup = "Manual"
         netchanel = cmbwirelesschannel.Text
         ' An empty channel, security mode, SSID or password is stored as a fixed default ("6-

@@ -33,7 +33,7 @@ Public Class frmrevcorans
         If rdr.HasRows Then
             rdr.Read()
             strcoransimg = rdr.Item(5)
-            piccorans.Image = Image.FromFile(gstrpath1 + "\" + strcoransimg)
+            piccorans.Image = Image.FromFile(System.IO.Path.Combine(gstrpath1, strcoransimg))
         End If
         rdr.Close()
     End Sub

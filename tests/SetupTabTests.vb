@@ -1,0 +1,22 @@
+Public Class SetupTabTests
+    <Fact>
+    Public Sub ConnectionTypeShowsItsPanelAndDhcpDisableMakesTheBoxesReadOnly()
+        NewQuestion(1, "accwireless", "ssidname")
+        Using frm As frmaccesspoint = OpenAccessPoint()
+            frm.butsetup.PerformClick()
+            frm.cmbbasicsetup.SelectedItem = "Static IP"
+            Assert.True(frm.panelstaticip.Visible)
+            Assert.False(frm.panelautodhcpip.Visible)
+            frm.cmbbasicsetup.SelectedItem = "Automatic Configuration - DHCP"
+            Assert.False(frm.panelstaticip.Visible)
+            Assert.True(frm.panelautodhcpip.Visible)
+
+            frm.rdodhcpenable.Checked = True
+            Assert.False(frm.DhcpStartIpTextBox.ReadOnly)
+            Assert.False(frm.Dns1Octet1TextBox.ReadOnly)
+            frm.rdodhcpdisable.Checked = True
+            Assert.True(frm.DhcpStartIpTextBox.ReadOnly)
+            Assert.True(frm.Dns1Octet1TextBox.ReadOnly)
+        End Using
+    End Sub
+End Class
