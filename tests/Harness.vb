@@ -23,18 +23,17 @@ Friend Module Harness
         blnrevcoransopen = False
         procto_accdatabase()
         Exec(File.ReadAllText(Path.Combine(shipped, "CCST-Security.sql")))
-        Exec("insert into waptypeques values (" & qid & ", 'wap', 'q', '" & questype & "', '" & quessubtype & "', 'corans.png', 'UA')")
+        Exec("insert into waptypeques values (?, 'wap', 'q', ?, ?, 'corans.png', 'UA')", qid, questype, quessubtype)
     End Sub
 
-    Friend Sub Exec(ByVal sql As String)
-        Dim cmd As New OleDb.OleDbCommand(sql, Connection)
-        cmd.ExecuteNonQuery()
+    Friend Sub Exec(ByVal sql As String, ByVal ParamArray values() As Object)
+        Command(sql, values).ExecuteNonQuery()
     End Sub
 
     ''' <summary>The first column of each row that a query returns.</summary>
-    Friend Function Rows(ByVal sql As String) As List(Of String)
+    Friend Function Rows(ByVal sql As String, ByVal ParamArray values() As Object) As List(Of String)
         Dim found As New List(Of String)
-        Dim rdr As OleDb.OleDbDataReader = New OleDb.OleDbCommand(sql, Connection).ExecuteReader()
+        Dim rdr As OleDb.OleDbDataReader = Command(sql, values).ExecuteReader()
         While rdr.Read()
             found.Add(CStr(rdr(0)))
         End While
@@ -42,13 +41,21 @@ Friend Module Harness
         Return found
     End Function
 
+    Private Function Command(ByVal sql As String, ByVal values() As Object) As OleDb.OleDbCommand
+        Dim cmd As New OleDb.OleDbCommand(sql, Connection)
+        For Each value As Object In values
+            cmd.Parameters.AddWithValue("?", value)
+        Next
+        Return cmd
+    End Function
+
     Friend Function UserAnswer() As String
-        Return Rows("select userans from waptypeques where qid=" & CurrentQuestionId)(0)
+        Return Rows("select userans from waptypeques where qid=?", CurrentQuestionId)(0)
     End Function
 
     ''' <summary>A wireless row of AP1 for the current question: AnsCor 1 for the correct answer.</summary>
     Friend Sub AddWirelessRow(ByVal netmode As String, ByVal ssid As String, ByVal channel As String, ByVal broadcast As String, ByVal secmode As String, ByVal secpass As String, ByVal anscor As Integer)
-        Exec("insert into accpoint_wireless values ('Manual', '" & netmode & "', '" & ssid & "', '" & channel & "', '" & broadcast & "', '" & secmode & "', 'Disable', 'AP1', '" & secpass & "', " & CurrentQuestionId & ", 1, " & anscor & ")")
+        Exec("insert into accpoint_wireless values ('Manual', ?, ?, ?, ?, ?, 'Disable', 'AP1', ?, ?, 1, ?)", netmode, ssid, channel, broadcast, secmode, secpass, CurrentQuestionId, anscor)
     End Sub
 
     Friend Function OpenAccessPoint() As frmaccesspoint

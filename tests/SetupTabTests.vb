@@ -3,6 +3,10 @@ Public Class SetupTabTests
     Public Sub ConnectionTypeShowsItsPanelAndDhcpDisableMakesTheBoxesReadOnly()
         NewQuestion(1, "accwireless", "ssidname")
         Using frm As frmaccesspoint = OpenAccessPoint()
+            ' With no stored DHCP row, DHCP opens disabled and the host name is the device's.
+            Assert.True(frm.rdodhcpdisable.Checked)
+            Assert.True(frm.DhcpStartIpTextBox.ReadOnly)
+            Assert.Equal("AP1", frm.txthostname.Text)
             frm.butsetup.PerformClick()
             frm.cmbbasicsetup.SelectedItem = "Static IP"
             Assert.True(frm.panelstaticip.Visible)
