@@ -6,6 +6,7 @@ Public Class WirelessTabTests
         Using frm As frmaccesspoint = OpenAccessPoint()
             frm.butwireless.PerformClick()
             Assert.True(frm.panelbasicwireset.Visible)
+            Assert.True(frm.panelwirelesssecurity.Width > frm.panelwirelesstext.Width)
             Assert.Equal("Wireless-G Only", frm.txtwirenetwmode.Text)
             Assert.Equal("", frm.txtssidname.Text)
             Assert.Equal("3- 2.422GHz", frm.cmbwirelesschannel.Text)
