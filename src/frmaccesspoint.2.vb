@@ -72,11 +72,18 @@ Partial Class frmaccesspoint
         ' Text assignment below.
         Me.cmbwirelesschannel.SelectedIndex = 5
         rdowiremanual.Checked = True
-        ' This reads only the first row for this device and question. Columns 1 to 4 are taken by
-        ' ordinal as network mode, SSID, channel and broadcast, so changing the table's column
-        ' order changes what lands in each control.
-        Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand("select * from accpoint_wireless where hostname='" & deviceused & "' and qid= " & CurrentQuestionId & " and userstatus=yes", Connection)
+        ' The learner's AnsCor=No row is read when there is one, else the AnsCor=yes row; only the
+        ' first row is read. Columns 1 to 4 are taken by ordinal as network mode, SSID, channel and
+        ' broadcast, so changing the table's column order changes what lands in each control.
+        Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand("select * from accpoint_wireless where hostname='" & deviceused & "' and qid= " & CurrentQuestionId & " and userstatus=yes and AnsCor=No", Connection)
         Dim dr As OleDb.OleDbDataReader = cmd.ExecuteReader
+        If Not dr.HasRows Then
+            dr.Close()
+            cmd = New OleDb.OleDbCommand("select * from accpoint_wireless where hostname=? and qid=? and userstatus=yes and AnsCor=yes", Connection)
+            cmd.Parameters.AddWithValue("@hostname", deviceused)
+            cmd.Parameters.AddWithValue("@qid", CurrentQuestionId)
+            dr = cmd.ExecuteReader
+        End If
         If dr.HasRows Then
             dr.Read()
             Me.txtwirenetwmode.Text = dr(1)

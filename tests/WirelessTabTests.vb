@@ -23,6 +23,7 @@ Public Class WirelessTabTests
             Assert.Equal("Mine", frm.txtssidname.Text)
             Assert.Equal("Disabled", frm.cmbsecmode.Text)
             frm.butwireless.PerformClick()
+            Assert.Equal("Mine", frm.txtssidname.Text)
             frm.SwitchButton2.PerformClick()
             Assert.True(frm.panwiresecmode.Visible)
             Assert.False(frm.txtweppassword.Visible)
