@@ -104,6 +104,7 @@ Partial Class frmaccesspoint
                 Me.rdossiddisable.Checked = True
             End If
         End If
+        dr.Close()
     End Sub
     Private Sub frmaccesspoint_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Select Case e.CloseReason
@@ -509,6 +510,9 @@ Partial Class frmaccesspoint
                     drwep.Read()
                     ' Column 8 is read as the stored password or pass phrase.
                     Me.txtweppassword.Text = drwep(8)
+                    If Me.txtweppassword.Text = "UA" Then
+                        Me.txtweppassword.Text = ""
+                    End If
                 Else
                     Me.txtweppassword.Text = ""
                 End If
@@ -525,6 +529,9 @@ Partial Class frmaccesspoint
                 If drwa2psk.HasRows Then
                     drwa2psk.Read()
                     Me.txtweppassword.Text = drwa2psk(8)
+                    If Me.txtweppassword.Text = "UA" Then
+                        Me.txtweppassword.Text = ""
+                    End If
                 Else
                     Me.txtweppassword.Text = ""
                 End If

@@ -56,10 +56,7 @@ Partial Public Class frmaccesspoint
             ' Val yields 0 for empty or non-numeric text and reads leading digits, so "12ab"
             ' becomes 12.
             maxdhcp = Val(MaxDhcpUsersTextBox.Text)
-            ' This is an implicit conversion, so empty or non-numeric lease text raises an
-            ' exception instead of becoming 0. The reset routine sets the box to 0, which
-            ' converts.
-            clientlease = txtclientlease.Text
+            clientlease = Val(txtclientlease.Text)
             macdhcp = "00A0.c914."
             macdhcp = macdhcp & CreateMacAddr()
             ' This page reads the txtsetupstatic and txtstatic DNS boxes; the third DNS server
@@ -98,9 +95,9 @@ Partial Public Class frmaccesspoint
         Else
             gateway = "UA"
         End If
-        ' Keeps one row per hostname and question: the row is updated if found, otherwise
+        ' Keeps one user row per hostname and question: the row is updated if found, otherwise
         ' inserted.
-        cmd = New OleDb.OleDbCommand("select * from accpoint_setup_staticip where hostname=? and qid=?", Connection)
+        cmd = New OleDb.OleDbCommand("select * from accpoint_setup_staticip where hostname=? and qid=? and userstatus=yes", Connection)
         AddParameters(cmd, deviceused, CurrentQuestionId)
         dtr = cmd.ExecuteReader()
         If dtr.HasRows = True Then
@@ -168,7 +165,7 @@ Partial Public Class frmaccesspoint
                 startip = "UA"
             End If
             maxdhcp = Val(MaxDhcpUsersTextBox.Text)
-            clientlease = txtclientlease.Text
+            clientlease = Val(txtclientlease.Text)
             macdhcp = "00A0.c914."
             macdhcp = macdhcp & CreateMacAddr()
             If Dns1Octet1TextBox.Text <> "" And Dns1Octet2TextBox.Text <> "" And Dns1Octet3TextBox.Text <> "" And Dns1Octet4TextBox.Text <> "" Then
@@ -187,7 +184,7 @@ Partial Public Class frmaccesspoint
             staticdns2 = "UA"
             macdhcp = "UA"
         End If
-        cmd = New OleDb.OleDbCommand("select * from accpoint_setup_autoconfdhcp where hostname=? and qid=?", Connection)
+        cmd = New OleDb.OleDbCommand("select * from accpoint_setup_autoconfdhcp where hostname=? and qid=? and userstatus=yes", Connection)
         AddParameters(cmd, deviceused, CurrentQuestionId)
         dtr = cmd.ExecuteReader()
         If dtr.HasRows = True Then

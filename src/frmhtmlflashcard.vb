@@ -53,7 +53,7 @@ Public Class frmhtmlflashcard
                 rd.Read()
                 ' With no matching question row the placeholder is replaced by an empty
                 ' explanation.
-                strexpln = rd(0)
+                strexpln = rd(0).ToString()
             End If
 
             rd.Close()
@@ -74,9 +74,16 @@ Public Class frmhtmlflashcard
             WebBrowser1.Navigate(gstrpath1 & "\testexpln.html")
 
         End If
+
+
+    End Sub
+
+    ''' <summary>
+    ''' Each page that the browser loads has a new Document, so the click handler is bound once the
+    ''' page is complete.
+    ''' </summary>
+    Private Sub WebBrowser1_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
         AddHandler WebBrowser1.Document.Click, AddressOf WebBrowser1_click
-
-
     End Sub
 
     Private Sub DisplayHtml(strhtml As String)
@@ -188,7 +195,7 @@ Public Class frmhtmlflashcard
 
 
     Private Sub mnuremovehighlights_Click(sender As Object, e As EventArgs) Handles mnuremovehighlights.Click
-        Dim unhighlightecolor As String = "#00ffffff"
+        Dim unhighlightecolor As String = "transparent"
         ' Removing highlights is not stored here; it is kept only when the user closes the window.
         WebBrowser1.Document.ExecCommand("BackColor", False, unhighlightecolor)
 

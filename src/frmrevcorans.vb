@@ -30,12 +30,15 @@ Public Class frmrevcorans
         ' that file locked while the image is in use.
         cmd = New OleDbCommand("select * from waptypeques where qid=" + CStr(CurrentQuestionId), Connection)
         rdr = cmd.ExecuteReader()
-        If rdr.HasRows Then
-            rdr.Read()
-            strcoransimg = rdr.Item(5)
-            piccorans.Image = Image.FromFile(System.IO.Path.Combine(gstrpath1, strcoransimg))
-        End If
-        rdr.Close()
+        Try
+            If rdr.HasRows Then
+                rdr.Read()
+                strcoransimg = rdr.Item(5)
+                piccorans.Image = Image.FromFile(System.IO.Path.Combine(gstrpath1, strcoransimg))
+            End If
+        Finally
+            rdr.Close()
+        End Try
     End Sub
 
     ''' <summary>

@@ -1,22 +1,30 @@
 Public Class FlashCardTests
+    ''' <summary>Clicks Flash Card; an exception in the flash card's Load fails the test.</summary>
     Private Shared Sub ClickFlashCard()
         gstrflashcard = "Card"
+        Dim thrown As Exception = Nothing
+        Dim record As Threading.ThreadExceptionEventHandler = Sub(sender, e) thrown = e.Exception
+        AddHandler Application.ThreadException, record
         Using frm As frmaccesspoint = OpenAccessPoint()
             frm.butflashcard.PerformClick()
         End Using
+        RemoveHandler Application.ThreadException, record
+        Assert.Null(thrown)
         Assert.True(blnflashcardopen)
     End Sub
 
     ' The page is shown in a WebBrowser, which has no engine under Mono: these test what runs
     ' before it, the page file that the flash card writes.
-    <Fact>
-    Public Sub FlashCardPutsTheExplanationIntoTheQuestionPage()
+    <Theory>
+    <InlineData("The SSID names the network.")>
+    <InlineData(Nothing)>
+    Public Sub FlashCardPutsTheExplanationIntoTheQuestionPage(ByVal expln As String)
         NewQuestion(1, "accwireless", "ssidname")
-        Exec("insert into Questions values (1, 'The SSID names the network.')")
+        Exec("insert into Questions values (1, ?)", If(expln, DBNull.Value))
         ClickFlashCard()
         Dim template As String = File.ReadAllText(Path.Combine(gstrpath1, "question.txt"))
         Assert.Contains("<expln></expln>", template)
-        Assert.Equal(template.Replace("<expln></expln>", "The SSID names the network."), File.ReadAllText(Path.Combine(gstrpath1, "testexpln.html")))
+        Assert.Equal(template.Replace("<expln></expln>", expln), File.ReadAllText(Path.Combine(gstrpath1, "testexpln.html")))
     End Sub
 
     <Fact>

@@ -52,4 +52,30 @@ Public Class SaveTests
         frm.butwirelesssave.PerformClick()
         Assert.Equal({"UA|UA|UA"}, Rows(staticrow))
     End Sub
+
+    <Fact>
+    Public Sub WhereOnlyTheAnswerRowsExistTheSaveAddsTheLearnersRows()
+        NewQuestion(1, "accwireless", "ssidname")
+        Exec("insert into accpoint_setup_autoconfdhcp values ('UA', 'UA', 'UA', 0, 0, 'UA', 'UA', 'AP1', 'FastEthernet0', 'UA', 'UA', 'Answer', 'UA', 'UA', 1, 0)")
+        Exec("insert into accpoint_setup_staticip values ('10.0.0.9', 'UA', 'UA', 'UA', 'UA', 'UA', 0, 0, 'UA', 'UA', 'AP1', 'FastEthernet0', 'UA', 'UA', 'Answer', 'UA', 'UA', 1, 0)")
+        Dim frm As frmaccesspoint = OpenAccessPoint()
+        frm.txtroutername.Text = "Mine"
+        frm.cmbbasicsetup.SelectedItem = "Static IP"
+        frm.butwirelesssave.PerformClick()
+        Assert.Equal({"Mine"}, Rows("select router_name from accpoint_setup_autoconfdhcp where qid=1 and userstatus=1"))
+        Assert.Equal({"Mine"}, Rows("select router_name from accpoint_setup_staticip where qid=1 and userstatus=1"))
+        Assert.Equal({"Answer", "Answer"}, Rows("select router_name from accpoint_setup_autoconfdhcp where userstatus=0 union all select router_name from accpoint_setup_staticip where userstatus=0"))
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptyLeaseBoxIsSavedAsZero()
+        NewQuestion(1, "accwireless", "ssidname")
+        Dim frm As frmaccesspoint = OpenAccessPoint()
+        frm.rdodhcpenable.Checked = True
+        frm.txtclientlease.Text = ""
+        frm.cmbbasicsetup.SelectedItem = "Static IP"
+        frm.butwirelesssave.PerformClick()
+        Assert.True(frm.IsDisposed)
+        Assert.Equal({"0", "0"}, Rows("select client_leasetime from accpoint_setup_autoconfdhcp union all select client_leasetime from accpoint_setup_staticip"))
+    End Sub
 End Class
