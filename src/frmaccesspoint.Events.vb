@@ -4,7 +4,7 @@ Partial Class frmaccesspoint
     ''' <summary>
     ''' Only ReadOnly is toggled, not Enabled, so the DHCP and DNS values stay visible.
     ''' </summary>
-    Private Sub enabledhpcontrols()
+    Private Sub enabledhcpcontrols()
         Me.DhcpStartIpTextBox.ReadOnly = False
         Me.txtclientlease.ReadOnly = False
         Me.MaxDhcpUsersTextBox.ReadOnly = False
@@ -47,8 +47,8 @@ Partial Class frmaccesspoint
         basicsetuptablepanellayout.Visible = False
         wirelesstablepanellayout.Visible = True
         ' The two rows swap sizes to follow which layout is shown. The visible one gets a percent
-        ' height and the other shrinks to 3 pixels. This path uses 65 percent, while bsw1_Click
-        ' uses 70.
+        ' height and the other shrinks to 3 pixels. This path uses 65 percent, while
+        ' SwitchButton1_Click uses 70.
         TableLayoutPanel1.RowStyles(2).SizeType = SizeType.Absolute
         TableLayoutPanel1.RowStyles(2).Height = 3
         TableLayoutPanel1.RowStyles(3).SizeType = SizeType.Percent
@@ -187,14 +187,14 @@ Partial Class frmaccesspoint
     ''' butwireless_Click, so those caption strings must match these cases exactly. "DDNS" does
     ''' nothing.
     ''' </summary>
-    Private Sub bsw2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwitchButton2.Click
+    Private Sub SwitchButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwitchButton2.Click
         Select Case SwitchButton2.Text
             Case "DDNS"
             Case "Wireless Security"
                 ctlendisin_wireless_secmode()
         End Select
     End Sub
-    Private Sub bsw1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwitchButton1.Click
+    Private Sub SwitchButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwitchButton1.Click
         Select Case SwitchButton1.Text
             Case "Basic Setup"
                 basicsetuptablepanellayout.Visible = True
@@ -218,7 +218,7 @@ Partial Class frmaccesspoint
     ''' <summary>
     ''' As with SwitchButton2, the caption selects the page, and "MAC Address Clone" does nothing.
     ''' </summary>
-    Private Sub bsw3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwitchButton3.Click
+    Private Sub SwitchButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SwitchButton3.Click
         Select Case SwitchButton3.Text
             Case "MAC Address Clone"
             Case "Wireless MAC Filter"
@@ -249,7 +249,6 @@ Partial Class frmaccesspoint
     ''' cleared.
     ''' </summary>
     Private Sub fetch_wireless_macdetails()
-        Dim iscount As Integer = 0
         Dim cmd As OleDb.OleDbCommand
         Dim drwireless_macfilter As OleDb.OleDbDataReader
         Me.rdomacpermit.Checked = False

@@ -63,7 +63,7 @@ Partial Public Class frmaccesspoint
         Dim accpoint As OleDbCommand
         Dim readaccpoint As OleDbDataReader
         Dim strdblocalip, strdblocalsubmask, strdbdhcpserverstartip, strdbdns1ip, strdbdns2ip As String
-        Dim strdbmaxdhcpusers, strdbclientlease As Integer
+        Dim intdbmaxdhcpusers, intdbclientlease As Integer
         Dim strarrlocalip(), strarrdhcpserverstartip(), strarrdns1ip(), strarrdns2ip() As String
         Dim strroutername As String = ""
         Dim strhostname As String = ""
@@ -85,8 +85,8 @@ Partial Public Class frmaccesspoint
             strdblocalip = readaccpoint.Item(0)
             strdblocalsubmask = readaccpoint.Item(1)
             strdbdhcpserverstartip = readaccpoint.Item(2)
-            strdbmaxdhcpusers = readaccpoint.Item(3)
-            strdbclientlease = readaccpoint.Item(4)
+            intdbmaxdhcpusers = readaccpoint.Item(3)
+            intdbclientlease = readaccpoint.Item(4)
             strdbdns1ip = readaccpoint.Item(5)
             strdbdns2ip = readaccpoint.Item(6)
             strroutername = readaccpoint.Item(11)
@@ -110,7 +110,7 @@ Partial Public Class frmaccesspoint
         If UBound(strarrdhcpserverstartip) > 0 Then
             Me.rdodhcpdisable.Checked = False
             Me.rdodhcpenable.Checked = True
-            Call enabledhpcontrols()
+            Call enabledhcpcontrols()
             Me.lbldhcpstartip1.Text = strarrdhcpserverstartip(0) & "." & strarrdhcpserverstartip(1) & "." & strarrdhcpserverstartip(2) & "."
             Me.DhcpStartIpTextBox.Text = strarrdhcpserverstartip(3)
         Else
@@ -145,11 +145,11 @@ Partial Public Class frmaccesspoint
 
         ' A zero maximum, including the missing-row case, leaves the box unchanged. The client
         ' lease below is always written, so it shows 0 when no row was found.
-        If strdbmaxdhcpusers <> 0 Then
-            Me.MaxDhcpUsersTextBox.Text = strdbmaxdhcpusers
+        If intdbmaxdhcpusers <> 0 Then
+            Me.MaxDhcpUsersTextBox.Text = intdbmaxdhcpusers
         End If
 
-        Me.txtclientlease.Text = strdbclientlease
+        Me.txtclientlease.Text = intdbclientlease
 
         If strroutername <> "UA" Then
             Me.txtroutername.Text = strroutername

@@ -7,14 +7,12 @@ Public Class frmhtmlflashcard
 
 
     Private Sub frmhtmlflashcard_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        Dim blncancel As Boolean = e.Cancel
         If e.CloseReason = CloseReason.UserClosing Then
             ' Highlights are saved and the temp page deleted only when the user closes the window;
             ' closes started by code or by Windows skip this and leave blnflashcardopen unchanged.
             save_userhighlightedhtmlfile()
             delete_temphtmlfile()
             blnflashcardopen = False
-            blncancel = False
 
         End If
     End Sub
@@ -36,12 +34,12 @@ Public Class frmhtmlflashcard
         Dim strexpln As String = ""
 
         'first check if the explanation exists in the html file path table, if so fetch the expln from there.
-        Dim strfecthedexpln As String = fetch_explnfromtblhtmlpathtable()
+        Dim strfetchedexpln As String = fetch_explnfromtblhtmlpathtable()
 
         ' A saved page of "NA" counts as no saved page, so the explanation is rebuilt from the
         ' Questions table.
-        If strfecthedexpln <> "" And strfecthedexpln <> "NA" Then
-            DisplayHtml(strfecthedexpln)
+        If strfetchedexpln <> "" And strfetchedexpln <> "NA" Then
+            DisplayHtml(strfetchedexpln)
         Else
             'else get explanation from database
             Dim cmd As OleDb.OleDbCommand = New OleDb.OleDbCommand("select Expln from Questions where QId=?", Connection)
@@ -195,9 +193,9 @@ Public Class frmhtmlflashcard
 
 
     Private Sub mnuremovehighlights_Click(sender As Object, e As EventArgs) Handles mnuremovehighlights.Click
-        Dim unhighlightecolor As String = "transparent"
+        Dim unhighlightcolor As String = "transparent"
         ' Removing highlights is not stored here; it is kept only when the user closes the window.
-        WebBrowser1.Document.ExecCommand("BackColor", False, unhighlightecolor)
+        WebBrowser1.Document.ExecCommand("BackColor", False, unhighlightcolor)
 
         WebBrowser1.Document.ExecCommand("Unselect", False, "null")
 

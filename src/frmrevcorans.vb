@@ -9,11 +9,9 @@ Public Class frmrevcorans
     ''' Only a close by the user clears blnrevcoransopen. Other close reasons leave the flag set.
     ''' </summary>
     Private Sub frmrevcorans_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        Dim blncancel As Boolean = e.Cancel
         Select Case e.CloseReason
             Case CloseReason.UserClosing
                 blnrevcoransopen = False
-                blncancel = False
         End Select
 
     End Sub
